@@ -116,6 +116,7 @@ namespace AxetTT37
             get { return deviceActive; }
             set
             {
+                // Selecting the line again sets its error, or clears it when the line exists.
                 DeviceID = deviceID;
                 deviceActive = value && Line != null;
             }
