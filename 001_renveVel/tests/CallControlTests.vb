@@ -134,6 +134,16 @@ Public Class CallControlTests
     End Sub
 
     <Fact>
+    Public Sub AnAnsweredIncomingCallAndTheCallsAfterItRaiseConnected()
+        Dim handle = Line.FarEndCalls("0897777")
+        Line.FarEndAnswers(handle)
+        Line.FarEndHangsUp(handle)
+        ctl.CallNumber("0301234")
+        Line.FarEndAnswers(Line.CallHandle)
+        Assert.Equal({"incoming 0897777", "connected 0897777", "end 0897777", "connected 00301234"}, heard)
+    End Sub
+
+    <Fact>
     Public Sub TheListMenuRedialsSearchesAndDeletes()
         MissedCall("0301234")
         MissedCall("0405678")

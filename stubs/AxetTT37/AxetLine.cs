@@ -207,7 +207,7 @@ namespace AxetTT37
         public int FarEndCalls(string number)
         {
             int handle = NewCall(Inbound, number);
-            Fire(sink => sink.OnOffering(handle));
+            Fire(handle, sink => sink.OnOffering(handle));
             return handle;
         }
 
@@ -215,15 +215,15 @@ namespace AxetTT37
         public void FarEndAnswers(int callHandle)
         {
             calls[callHandle - 1].Connected = true;
-            Fire(sink => sink.OnConnected(callHandle));
-            Fire(sink => sink.OnConnectedID(callHandle));
+            Fire(callHandle, sink => sink.OnConnected(callHandle));
+            Fire(callHandle, sink => sink.OnConnectedID(callHandle));
         }
 
         /// <summary>The far end hangs up call callHandle; CallHangup ends the current call this way too.</summary>
         public void FarEndHangsUp(int callHandle)
         {
             calls[callHandle - 1].Ended = true;
-            Fire(sink => sink.OnCallEnd(callHandle));
+            Fire(callHandle, sink => sink.OnCallEnd(callHandle));
         }
 
         private int NewCall(int origin, string number)
@@ -238,9 +238,11 @@ namespace AxetTT37
             ErrorText = text;
         }
 
-        // Events reach the wrapper only as the control's connection point calls its sinks.
-        private void Fire(Action<cyraTia.IetLineEvents> call)
+        // Events reach the wrapper only as the control's connection point calls its sinks. The
+        // event's call is made current first, as the controls read it from the current call.
+        private void Fire(int callHandle, Action<cyraTia.IetLineEvents> call)
         {
+            CallHandle = callHandle;
             foreach (cyraTia.IetLineEvents sink in point.Sinks)
             {
                 call(sink);
