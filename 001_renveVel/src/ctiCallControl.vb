@@ -114,8 +114,7 @@ Public Class ctiCallControl
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub ctiCallControl_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' The Tag is set only when the device starts out inactive. If it is already active, the
-        ' Tag stays unset and clicks fall to Case Else.
+        ' The line is opened unless it is already open; the Tag is set in both cases.
         AxetLine1.Enabled = True
 
         AxetLine1.DeviceID = _DeviceID
@@ -124,16 +123,16 @@ Public Class ctiCallControl
         AxetLine1.PrivilegeOwner = True
         If Not AxetLine1.DeviceActive Then
             AxetLine1.DeviceActive = True
-            If AxetLine1.DeviceActive Then
-                pbDialHangUp.Image = My.Resources.PhoneGreen32
-                pbDialHangUp.Tag = "CALL"
-                _DeviceName = AxetLine1.DeviceName
-            Else
-                pbDialHangUp.Image = My.Resources.PhoneGrey32
-                pbDialHangUp.Tag = "ERROR"
-                ' AddStatus drops entries with a blank number, so this error is not listed.
-                AddStatus(AxetLine1.ErrorText, "")
-            End If
+        End If
+        If AxetLine1.DeviceActive Then
+            pbDialHangUp.Image = My.Resources.PhoneGreen32
+            pbDialHangUp.Tag = "CALL"
+            _DeviceName = AxetLine1.DeviceName
+        Else
+            pbDialHangUp.Image = My.Resources.PhoneGrey32
+            pbDialHangUp.Tag = "ERROR"
+            ' AddStatus drops entries with a blank number, so this error is not listed.
+            AddStatus(AxetLine1.ErrorText, "")
         End If
        
     End Sub
@@ -178,6 +177,8 @@ Public Class ctiCallControl
                     pbDialHangUp.Tag = "CALL"
                 End If
             Case "HANGUP"
+                ' Other calls' events make their call current, so the own call is selected first.
+                AxetLine1.CallHandle = _OutCallHandle
                 AxetLine1.CallMonitorSilenceActive = False
                 ' If the hangup fails, the button stays in the HANGUP state.
                 If AxetLine1.CallHangup() Then
@@ -249,7 +250,9 @@ Public Class ctiCallControl
 
         ' Wenn der Listeneintrag das momentan ausgewählte Element ist, den Hintergrund einfärben.
         If (e.State And DrawItemState.Selected) = DrawItemState.Selected Then
-            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(157, 235, 124)), e.Bounds)
+            Using br As New SolidBrush(Color.FromArgb(157, 235, 124))
+                e.Graphics.FillRectangle(br, e.Bounds)
+            End Using
         End If
 
         ' Den Text des Listeneintrags zeichnen.

@@ -23,7 +23,7 @@ Public Class ctiConfigControl
             ' This call is required by the designer.
             InitializeComponent()
         Catch ex As Exception
-
+            Throw
         End Try
         ' Add any initialization after the InitializeComponent() call.
 

@@ -59,6 +59,16 @@ Public Class CallControlTests
     Public Sub ALineThatOpensShowsCallAndGivesItsName()
         Assert.Equal("CALL", State)
         Assert.Equal(AxetLine.Lines(0).Name, ctl.DeviceName)
+
+        ' A line that is already open when the control loads.
+        form.Controls.Clear()
+        Dim opened As New ctiCallControl
+        opened.AxetLine1.DeviceActive = True
+        Show(opened)
+        Assert.Equal("CALL", State)
+        Assert.Equal(AxetLine.Lines(0).Name, ctl.DeviceName)
+        ctl.CallNumber("0301234")
+        Assert.Equal("HANGUP", State)
     End Sub
 
     <Fact>
@@ -82,6 +92,17 @@ Public Class CallControlTests
 
         ctl.CallNumber("110")
         Assert.Equal("110", Line.CallPhoneNumber)
+    End Sub
+
+    <Fact>
+    Public Sub HangingUpEndsTheOwnCallAfterAnotherCallCameIn()
+        ctl.CallNumber("0301234")
+        Dim own = Line.CallHandle
+        MissedCall("0897777")
+        Raise(ctl.pbDialHangUp, "OnClick", EventArgs.Empty)
+        Assert.Equal("CALL", State)
+        Assert.Equal(own, Line.CallHandle)
+        Assert.False(Line.CallHangup())
     End Sub
 
     <Fact>
