@@ -19,15 +19,15 @@ namespace cyraTia
         /// </summary>
         void Finalize()
         {
-            bool flag1 = false;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint != null)
                 {
-                    foreach (cyraTia.IetLineEvents_SinkHelper helper1 in this.m_aEventSinkHelpers)
+                    foreach (cyraTia.IetLineEvents_SinkHelper sinkHelper in this.m_aEventSinkHelpers)
                     {
-                        this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                        this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                     }
                     Marshal.ReleaseComObject(this.m_ConnectionPoint);
                 }
@@ -37,7 +37,7 @@ namespace cyraTia
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }

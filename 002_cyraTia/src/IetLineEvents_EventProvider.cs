@@ -12,19 +12,19 @@ namespace cyraTia
             // Looks up the component's event connection point and starts an empty subscription
             // list. It runs only under the instance lock and only while m_ConnectionPoint is null,
             // so the connection point and the list are always created together.
-            System.Runtime.InteropServices.ComTypes.IConnectionPoint local1;
-            System.Guid guid1;
+            System.Runtime.InteropServices.ComTypes.IConnectionPoint connectionPoint;
+            System.Guid guid;
             // These sixteen bytes identify the event interface this provider subscribes to. The
             // Guid byte-array constructor needs exactly sixteen of them and throws
             // ArgumentException for any other length, so the table must stay whole and in this
             // order.
-            byte[] bytes1 = new byte[] { 0xe7, 0xf3, 0xb8, 10, 120, 14, 0x2a, 0x41, 0x9f, 0x7d, 0x90, 0x65, 0xa1, 0x22, 0x21, 0xe0 };
-            guid1 = new System.Guid(bytes1);
+            byte[] bytes = new byte[] { 0xe7, 0xf3, 0xb8, 10, 120, 14, 0x2a, 0x41, 0x9f, 0x7d, 0x90, 0x65, 0xa1, 0x22, 0x21, 0xe0 };
+            guid = new System.Guid(bytes);
             // FindConnectionPoint is declared without PreserveSig, so a failing HRESULT surfaces
             // as an exception here. In that case m_ConnectionPoint stays null and the list is not
             // created, and the next add call simply tries the lookup again.
-            this.m_ConnectionPointContainer.FindConnectionPoint(ref guid1, out local1);
-            this.m_ConnectionPoint = local1;
+            this.m_ConnectionPointContainer.FindConnectionPoint(ref guid, out connectionPoint);
+            this.m_ConnectionPoint = connectionPoint;
             // This is always a fresh list. The previous one was either never created or was set to
             // null when the last subscription was removed.
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
@@ -36,16 +36,16 @@ namespace cyraTia
         /// </summary>
         public void add_OnAddressForward(cyraTia.IetLineEvents_OnAddressForwardEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                // Locks on this instance. flag1 becomes true only once the lock is actually held,
+                // Locks on this instance. lockTaken is set only once the lock is actually held,
                 // so the finally block never exits a lock this call did not take. Every add and
                 // remove method uses the same lock, which keeps the list and the connection point
                 // in step.
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 // The connection point is null both before the first subscription and after the
                 // last one has been removed. In either case this re-creates it together with a new
                 // list.
@@ -53,24 +53,24 @@ namespace cyraTia
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
                 // Advise runs before the helper is recorded. If it throws, nothing is added to the
                 // list, and the finally block still releases the lock.
-                this.m_ConnectionPoint.Advise(helper1, out num1);
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
                 // The cookie is the only handle for detaching this sink later; the matching remove
                 // passes it back to Unadvise.
-                helper1.m_dwCookie = num1;
+                sinkHelper.m_dwCookie = cookie;
                 // Only this one delegate field is set on the helper. Remove methods for other
                 // events test their own field, which stays null here, so they never match this
                 // helper.
-                helper1.m_OnAddressForwardDelegate = handler;
+                sinkHelper.m_OnAddressForwardDelegate = handler;
                 // The list holds nothing but helpers created this way, which is why the remove
                 // methods can cast its items without checking.
-                this.m_aEventSinkHelpers.Add(helper1);
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -84,15 +84,15 @@ namespace cyraTia
         /// </summary>
         public void remove_OnAddressForward(cyraTia.IetLineEvents_OnAddressForwardEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
                 // Takes the same instance lock as the add methods, so a subscription cannot be
                 // added while this search is in progress.
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 // The list is null before the first add and after the last remove. In both cases
                 // there is nothing to detach, and the connection point is never touched.
                 if (this.m_aEventSinkHelpers != null)
@@ -100,27 +100,27 @@ namespace cyraTia
                     // The count is read once, before anything is removed. The loop breaks
                     // immediately after its only RemoveAt, so the stale bound is never used to
                     // index the shortened list.
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
                         // Only the add methods put items into this list, and they only ever add
                         // SinkHelper instances.
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Delegate equality compares the target object and the method. A newly
                         // built delegate for the same method on the same object therefore matches
                         // the one stored at add time.
-                        if ((helper1.m_OnAddressForwardDelegate != null) && helper1.m_OnAddressForwardDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnAddressForwardDelegate != null) && sinkHelper.m_OnAddressForwardDelegate.Equals(handler))
                         {
                             // The helper leaves the list before Unadvise runs. If Unadvise throws,
                             // the helper is already gone from the list.
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
-                            // num2 holds the count from before RemoveAt, so a value of 1 means the
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            // count holds the size from before RemoveAt, so a value of 1 means the
                             // list is now empty. For example, with three sinks, removing one
                             // leaves two and the connection point is kept. With one sink, the
                             // count drops to zero and everything is released.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 // Releases this wrapper's reference to the connection point. Both
                                 // fields are then set to null, so no later call uses the released
@@ -133,13 +133,13 @@ namespace cyraTia
                             // per call.
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -152,29 +152,29 @@ namespace cyraTia
         /// </summary>
         public void add_OnAddressState(cyraTia.IetLineEvents_OnAddressStateEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 // Null here means either that nothing has been subscribed yet or that the last
                 // subscription was removed. Init rebuilds both fields.
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // This helper carries only the OnAddressState delegate. Removes for other events
                 // never match it.
-                helper1.m_OnAddressStateDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnAddressStateDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -187,29 +187,29 @@ namespace cyraTia
         /// </summary>
         public void remove_OnAddressState(cyraTia.IetLineEvents_OnAddressStateEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // The null check skips helpers that were created for a different event.
-                        if ((helper1.m_OnAddressStateDelegate != null) && helper1.m_OnAddressStateDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnAddressStateDelegate != null) && sinkHelper.m_OnAddressStateDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // The count was taken before removal. Reaching 1 here means this was
                             // the last subscription of any event, so the connection point is
                             // released.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -217,13 +217,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -236,27 +236,27 @@ namespace cyraTia
         /// </summary>
         public void add_OnBusy(cyraTia.IetLineEvents_OnBusyEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
                 // If this throws, the sink is not recorded and the lock is still released.
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Only this field is set, so the helper is tied to OnBusy alone.
-                helper1.m_OnBusyDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnBusyDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -269,28 +269,28 @@ namespace cyraTia
         /// </summary>
         public void remove_OnBusy(cyraTia.IetLineEvents_OnBusyEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Helpers for other events keep this field null and are passed over.
-                        if ((helper1.m_OnBusyDelegate != null) && helper1.m_OnBusyDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnBusyDelegate != null) && sinkHelper.m_OnBusyDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // Teardown happens only when the list held exactly one entry before
                             // this removal.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -298,13 +298,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -317,29 +317,29 @@ namespace cyraTia
         /// </summary>
         public void add_OnCallBegin(cyraTia.IetLineEvents_OnCallBeginEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     // After Init the list exists again, so the Add call below cannot hit a null
                     // list.
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Only the OnCallBegin field is filled. The other remove methods check their own
                 // fields and skip this helper.
-                helper1.m_OnCallBeginDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnCallBeginDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -352,30 +352,30 @@ namespace cyraTia
         /// </summary>
         public void remove_OnCallBegin(cyraTia.IetLineEvents_OnCallBeginEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Matching uses delegate equality, which compares the target and the
                         // method, not the reference.
-                        if ((helper1.m_OnCallBeginDelegate != null) && helper1.m_OnCallBeginDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnCallBeginDelegate != null) && sinkHelper.m_OnCallBeginDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
-                            // Example: with two subscriptions of any events, num2 is 2 and the
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            // Example: with two subscriptions of any events, count is 2 and the
                             // connection point stays in place. Only the removal of the final entry
                             // releases it.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -383,13 +383,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -402,27 +402,27 @@ namespace cyraTia
         /// </summary>
         public void add_OnCalledID(cyraTia.IetLineEvents_OnCalledIDEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
                 // The cookie from Advise is kept so the same sink can be unadvised later.
-                helper1.m_dwCookie = num1;
+                sinkHelper.m_dwCookie = cookie;
                 // The helper answers only for OnCalledID. A remove for any other event ignores it.
-                helper1.m_OnCalledIDDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnCalledIDDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -435,29 +435,29 @@ namespace cyraTia
         /// </summary>
         public void remove_OnCalledID(cyraTia.IetLineEvents_OnCalledIDEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Helpers created for other events have this field set to null and fail
                         // the first test.
-                        if ((helper1.m_OnCalledIDDelegate != null) && helper1.m_OnCalledIDDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnCalledIDDelegate != null) && sinkHelper.m_OnCalledIDDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
-                            // num2 is the count from before removal, so this branch runs only when
-                            // the list is now empty.
-                            if (num2 <= 1)
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            // count holds the size from before removal, so this branch runs only
+                            // when the list is now empty.
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -465,13 +465,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -484,26 +484,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnCallEnd(cyraTia.IetLineEvents_OnCallEndEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Only this delegate field is set, which ties the helper to OnCallEnd.
-                helper1.m_OnCallEndDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnCallEndDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -516,29 +516,29 @@ namespace cyraTia
         /// </summary>
         public void remove_OnCallEnd(cyraTia.IetLineEvents_OnCallEndEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // A null field means the helper belongs to another event.
-                        if ((helper1.m_OnCallEndDelegate != null) && helper1.m_OnCallEndDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnCallEndDelegate != null) && sinkHelper.m_OnCallEndDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // After this removal the list is empty only if it held one item
                             // before. In that case both fields are cleared, so the next add starts
                             // from Init.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -546,13 +546,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -565,27 +565,27 @@ namespace cyraTia
         /// </summary>
         public void add_OnCallerID(cyraTia.IetLineEvents_OnCallerIDEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
                 // Runs before anything is recorded, so a failed Advise leaves the list unchanged.
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // The helper carries only the OnCallerID delegate.
-                helper1.m_OnCallerIDDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnCallerIDDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -597,29 +597,29 @@ namespace cyraTia
         /// </summary>
         public void remove_OnCallerID(cyraTia.IetLineEvents_OnCallerIDEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Only helpers created by the OnCallerID add method get past the null
                         // test.
-                        if ((helper1.m_OnCallerIDDelegate != null) && helper1.m_OnCallerIDDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnCallerIDDelegate != null) && sinkHelper.m_OnCallerIDDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // A count of 1 before removal means this was the final subscription,
                             // so the connection point is released.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -627,13 +627,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -645,26 +645,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnCallInfo(cyraTia.IetLineEvents_OnCallInfoEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Only this field is filled. The other remove methods never match this helper.
-                helper1.m_OnCallInfoDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnCallInfoDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -676,28 +676,28 @@ namespace cyraTia
         /// </summary>
         public void remove_OnCallInfo(cyraTia.IetLineEvents_OnCallInfoEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Delegates built from the same method and target compare equal here.
-                        if ((helper1.m_OnCallInfoDelegate != null) && helper1.m_OnCallInfoDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnCallInfoDelegate != null) && sinkHelper.m_OnCallInfoDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // The release happens only when the removed helper was the last one in
                             // the list.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -705,13 +705,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -724,26 +724,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnCallMediaModeChange(cyraTia.IetLineEvents_OnCallMediaModeChangeEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Ties the helper to OnCallMediaModeChange alone.
-                helper1.m_OnCallMediaModeChangeDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnCallMediaModeChangeDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -756,28 +756,28 @@ namespace cyraTia
         /// </summary>
         public void remove_OnCallMediaModeChange(cyraTia.IetLineEvents_OnCallMediaModeChangeEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Helpers for other events keep this field null and are skipped.
-                        if ((helper1.m_OnCallMediaModeChangeDelegate != null) && helper1.m_OnCallMediaModeChangeDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnCallMediaModeChangeDelegate != null) && sinkHelper.m_OnCallMediaModeChangeDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
-                            // Example: with one subscription, num2 is 1, so the connection point
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            // Example: with one subscription, count is 1, so the connection point
                             // is released and both fields become null.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -785,13 +785,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -803,27 +803,27 @@ namespace cyraTia
         /// </summary>
         public void add_OnCallOwnerChange(cyraTia.IetLineEvents_OnCallOwnerChangeEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
                 // If Advise fails, no helper enters the list and the lock is still released.
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Only the OnCallOwnerChange field is set on this helper.
-                helper1.m_OnCallOwnerChangeDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnCallOwnerChangeDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -836,27 +836,27 @@ namespace cyraTia
         /// </summary>
         public void remove_OnCallOwnerChange(cyraTia.IetLineEvents_OnCallOwnerChangeEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // The null test skips helpers that belong to other events.
-                        if ((helper1.m_OnCallOwnerChangeDelegate != null) && helper1.m_OnCallOwnerChangeDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnCallOwnerChangeDelegate != null) && sinkHelper.m_OnCallOwnerChangeDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // Teardown only happens when this removal empties the list.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -864,13 +864,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -883,26 +883,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnCallState(cyraTia.IetLineEvents_OnCallStateEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // The helper is tied to OnCallState alone.
-                helper1.m_OnCallStateDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnCallStateDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -915,28 +915,28 @@ namespace cyraTia
         /// </summary>
         public void remove_OnCallState(cyraTia.IetLineEvents_OnCallStateEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Equality compares the delegate's target and method.
-                        if ((helper1.m_OnCallStateDelegate != null) && helper1.m_OnCallStateDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnCallStateDelegate != null) && sinkHelper.m_OnCallStateDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
-                            // num2 is the count from before RemoveAt, so 1 means the list is now
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            // count holds the size from before RemoveAt, so 1 means the list is now
                             // empty.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -944,13 +944,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -963,26 +963,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnConferenced(cyraTia.IetLineEvents_OnConferencedEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Only this delegate is set, so removes for other events never match this helper.
-                helper1.m_OnConferencedDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnConferencedDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -995,28 +995,28 @@ namespace cyraTia
         /// </summary>
         public void remove_OnConferenced(cyraTia.IetLineEvents_OnConferencedEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Helpers with a null OnConferenced field belong to other events.
-                        if ((helper1.m_OnConferencedDelegate != null) && helper1.m_OnConferencedDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnConferencedDelegate != null) && sinkHelper.m_OnConferencedDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // The connection point is released only after the last subscription is
                             // gone.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -1024,13 +1024,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1043,26 +1043,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnConnected(cyraTia.IetLineEvents_OnConnectedEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // This helper answers only for OnConnected.
-                helper1.m_OnConnectedDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnConnectedDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1074,28 +1074,28 @@ namespace cyraTia
         /// </summary>
         public void remove_OnConnected(cyraTia.IetLineEvents_OnConnectedEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // A new delegate built for the same target and method matches here.
-                        if ((helper1.m_OnConnectedDelegate != null) && helper1.m_OnConnectedDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnConnectedDelegate != null) && sinkHelper.m_OnConnectedDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
-                            // Example: with two sinks, num2 is 2 and nothing is released. With one
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            // Example: with two sinks, count is 2 and nothing is released. With one
                             // sink, both fields are cleared.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -1103,13 +1103,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1121,26 +1121,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnConnectedID(cyraTia.IetLineEvents_OnConnectedIDEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Only the OnConnectedID field is set on this helper.
-                helper1.m_OnConnectedIDDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnConnectedIDDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1152,28 +1152,28 @@ namespace cyraTia
         /// </summary>
         public void remove_OnConnectedID(cyraTia.IetLineEvents_OnConnectedIDEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Helpers for other events fail this test because their field is null.
-                        if ((helper1.m_OnConnectedIDDelegate != null) && helper1.m_OnConnectedIDDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnConnectedIDDelegate != null) && sinkHelper.m_OnConnectedIDDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // This branch runs only when the list held exactly one entry before
                             // the removal.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -1181,13 +1181,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1200,26 +1200,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnDevSpecific(cyraTia.IetLineEvents_OnDevSpecificEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // The helper is bound to OnDevSpecific alone.
-                helper1.m_OnDevSpecificDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnDevSpecificDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1232,29 +1232,29 @@ namespace cyraTia
         /// </summary>
         public void remove_OnDevSpecific(cyraTia.IetLineEvents_OnDevSpecificEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Only helpers created by the OnDevSpecific add method get past the null
                         // test.
-                        if ((helper1.m_OnDevSpecificDelegate != null) && helper1.m_OnDevSpecificDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnDevSpecificDelegate != null) && sinkHelper.m_OnDevSpecificDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // A count of 1 before removal means the list is now empty, so the
                             // connection point is released.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -1262,13 +1262,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1280,26 +1280,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnDevSpecificFeature(cyraTia.IetLineEvents_OnDevSpecificFeatureEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Only this field is filled, so other removes skip this helper.
-                helper1.m_OnDevSpecificFeatureDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnDevSpecificFeatureDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1311,27 +1311,27 @@ namespace cyraTia
         /// </summary>
         public void remove_OnDevSpecificFeature(cyraTia.IetLineEvents_OnDevSpecificFeatureEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Matching uses delegate equality on the target and the method.
-                        if ((helper1.m_OnDevSpecificFeatureDelegate != null) && helper1.m_OnDevSpecificFeatureDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnDevSpecificFeatureDelegate != null) && sinkHelper.m_OnDevSpecificFeatureDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // Teardown happens only after the final subscription has been removed.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -1339,13 +1339,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1358,26 +1358,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnDialing(cyraTia.IetLineEvents_OnDialingEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // This helper carries only the OnDialing delegate.
-                helper1.m_OnDialingDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnDialingDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1390,27 +1390,27 @@ namespace cyraTia
         /// </summary>
         public void remove_OnDialing(cyraTia.IetLineEvents_OnDialingEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // A null field marks a helper that belongs to another event.
-                        if ((helper1.m_OnDialingDelegate != null) && helper1.m_OnDialingDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnDialingDelegate != null) && sinkHelper.m_OnDialingDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // Both fields are cleared only when this removal empties the list.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -1418,13 +1418,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1436,26 +1436,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnDialtone(cyraTia.IetLineEvents_OnDialtoneEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Ties the helper to OnDialtone alone.
-                helper1.m_OnDialtoneDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnDialtoneDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1468,28 +1468,28 @@ namespace cyraTia
         /// </summary>
         public void remove_OnDialtone(cyraTia.IetLineEvents_OnDialtoneEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // The null test skips helpers for other events.
-                        if ((helper1.m_OnDialtoneDelegate != null) && helper1.m_OnDialtoneDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnDialtoneDelegate != null) && sinkHelper.m_OnDialtoneDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
-                            // num2 counts the entries from before removal, so 1 means this was the
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            // count holds the size from before removal, so 1 means this was the
                             // last one.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -1497,13 +1497,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1515,26 +1515,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnDigitReceived(cyraTia.IetLineEvents_OnDigitReceivedEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Only the OnDigitReceived field is set on this helper.
-                helper1.m_OnDigitReceivedDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnDigitReceivedDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1547,27 +1547,27 @@ namespace cyraTia
         /// </summary>
         public void remove_OnDigitReceived(cyraTia.IetLineEvents_OnDigitReceivedEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Equality compares the target and method of the delegates.
-                        if ((helper1.m_OnDigitReceivedDelegate != null) && helper1.m_OnDigitReceivedDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnDigitReceivedDelegate != null) && sinkHelper.m_OnDigitReceivedDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // The connection point is released only when no subscriptions remain.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -1575,13 +1575,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1593,26 +1593,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnDigitsGathered(cyraTia.IetLineEvents_OnDigitsGatheredEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // The helper is bound to OnDigitsGathered only.
-                helper1.m_OnDigitsGatheredDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnDigitsGatheredDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1624,29 +1624,29 @@ namespace cyraTia
         /// </summary>
         public void remove_OnDigitsGathered(cyraTia.IetLineEvents_OnDigitsGatheredEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Helpers for other events have this field set to null and are passed
                         // over.
-                        if ((helper1.m_OnDigitsGatheredDelegate != null) && helper1.m_OnDigitsGatheredDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnDigitsGatheredDelegate != null) && sinkHelper.m_OnDigitsGatheredDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
-                            // Example: a single remaining sink makes num2 equal to 1, which
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            // Example: a single remaining sink makes count equal to 1, which
                             // triggers the release.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -1654,13 +1654,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1672,26 +1672,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnDigitsSent(cyraTia.IetLineEvents_OnDigitsSentEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Only this delegate is set on the helper.
-                helper1.m_OnDigitsSentDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnDigitsSentDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1703,27 +1703,27 @@ namespace cyraTia
         /// </summary>
         public void remove_OnDigitsSent(cyraTia.IetLineEvents_OnDigitsSentEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Only helpers created by the OnDigitsSent add method pass the null test.
-                        if ((helper1.m_OnDigitsSentDelegate != null) && helper1.m_OnDigitsSentDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnDigitsSentDelegate != null) && sinkHelper.m_OnDigitsSentDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // Teardown happens only when this removal empties the list.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -1731,13 +1731,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1750,26 +1750,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnDisconnected(cyraTia.IetLineEvents_OnDisconnectedEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // This helper answers only for OnDisconnected.
-                helper1.m_OnDisconnectedDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnDisconnectedDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1782,27 +1782,27 @@ namespace cyraTia
         /// </summary>
         public void remove_OnDisconnected(cyraTia.IetLineEvents_OnDisconnectedEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // A null field means the helper was created for another event.
-                        if ((helper1.m_OnDisconnectedDelegate != null) && helper1.m_OnDisconnectedDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnDisconnectedDelegate != null) && sinkHelper.m_OnDisconnectedDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // A count of 1 before removal means the list is now empty.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -1810,13 +1810,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1829,26 +1829,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnError(cyraTia.IetLineEvents_OnErrorEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Only the OnError field is set on this helper.
-                helper1.m_OnErrorDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnErrorDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1860,28 +1860,28 @@ namespace cyraTia
         /// </summary>
         public void remove_OnError(cyraTia.IetLineEvents_OnErrorEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Delegates with the same target and method compare equal here.
-                        if ((helper1.m_OnErrorDelegate != null) && helper1.m_OnErrorDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnErrorDelegate != null) && sinkHelper.m_OnErrorDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // The connection point is released only after the last subscription
                             // has been removed.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -1889,13 +1889,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1907,26 +1907,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnHold(cyraTia.IetLineEvents_OnHoldEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Ties this helper to OnHold alone.
-                helper1.m_OnHoldDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnHoldDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1938,27 +1938,27 @@ namespace cyraTia
         /// </summary>
         public void remove_OnHold(cyraTia.IetLineEvents_OnHoldEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // The null test skips helpers that belong to other events.
-                        if ((helper1.m_OnHoldDelegate != null) && helper1.m_OnHoldDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnHoldDelegate != null) && sinkHelper.m_OnHoldDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
-                            // num2 is the count from before RemoveAt, so 1 means nothing remains.
-                            if (num2 <= 1)
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            // count holds the size from before RemoveAt, so 1 means none remain.
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -1966,13 +1966,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -1985,26 +1985,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnHoldPendingConference(cyraTia.IetLineEvents_OnHoldPendingConferenceEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Only this delegate field is set on the helper.
-                helper1.m_OnHoldPendingConferenceDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnHoldPendingConferenceDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2016,28 +2016,28 @@ namespace cyraTia
         /// </summary>
         public void remove_OnHoldPendingConference(cyraTia.IetLineEvents_OnHoldPendingConferenceEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Helpers for other events fail this test because their field is null.
-                        if ((helper1.m_OnHoldPendingConferenceDelegate != null) && helper1.m_OnHoldPendingConferenceDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnHoldPendingConferenceDelegate != null) && sinkHelper.m_OnHoldPendingConferenceDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // Both fields are cleared only when the removed helper was the last
                             // one.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -2045,13 +2045,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2063,26 +2063,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnHoldPendingTransfer(cyraTia.IetLineEvents_OnHoldPendingTransferEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // The helper carries only the OnHoldPendingTransfer delegate.
-                helper1.m_OnHoldPendingTransferDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnHoldPendingTransferDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2095,27 +2095,27 @@ namespace cyraTia
         /// </summary>
         public void remove_OnHoldPendingTransfer(cyraTia.IetLineEvents_OnHoldPendingTransferEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Matching compares the delegate's target and method.
-                        if ((helper1.m_OnHoldPendingTransferDelegate != null) && helper1.m_OnHoldPendingTransferDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnHoldPendingTransferDelegate != null) && sinkHelper.m_OnHoldPendingTransferDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // Teardown happens only when this removal empties the list.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -2123,13 +2123,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2141,26 +2141,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnLineState(cyraTia.IetLineEvents_OnLineStateEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // This helper is bound to OnLineState only.
-                helper1.m_OnLineStateDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnLineStateDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2172,28 +2172,28 @@ namespace cyraTia
         /// </summary>
         public void remove_OnLineState(cyraTia.IetLineEvents_OnLineStateEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // A null field marks a helper created for another event.
-                        if ((helper1.m_OnLineStateDelegate != null) && helper1.m_OnLineStateDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnLineStateDelegate != null) && sinkHelper.m_OnLineStateDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
-                            // Example: with three sinks, num2 is 3 and nothing is released. Only
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            // Example: with three sinks, count is 3 and nothing is released. Only
                             // the final remove releases the connection point.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -2201,13 +2201,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2220,26 +2220,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnProceeding(cyraTia.IetLineEvents_OnProceedingEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Only the OnProceeding field is filled.
-                helper1.m_OnProceedingDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnProceedingDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2252,27 +2252,27 @@ namespace cyraTia
         /// </summary>
         public void remove_OnProceeding(cyraTia.IetLineEvents_OnProceedingEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Only helpers created by the OnProceeding add method pass the null test.
-                        if ((helper1.m_OnProceedingDelegate != null) && helper1.m_OnProceedingDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnProceedingDelegate != null) && sinkHelper.m_OnProceedingDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // A count of 1 before removal means this was the last subscription.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -2280,13 +2280,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2298,26 +2298,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnToneSent(cyraTia.IetLineEvents_OnToneSentEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Ties the helper to OnToneSent alone.
-                helper1.m_OnToneSentDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnToneSentDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2329,27 +2329,27 @@ namespace cyraTia
         /// </summary>
         public void remove_OnToneSent(cyraTia.IetLineEvents_OnToneSentEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Helpers for other events have this field null and are skipped.
-                        if ((helper1.m_OnToneSentDelegate != null) && helper1.m_OnToneSentDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnToneSentDelegate != null) && sinkHelper.m_OnToneSentDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // The connection point is released only when the list becomes empty.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -2357,13 +2357,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2375,26 +2375,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnIdle(cyraTia.IetLineEvents_OnIdleEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Only this delegate is set on the helper.
-                helper1.m_OnIdleDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnIdleDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2406,28 +2406,28 @@ namespace cyraTia
         /// </summary>
         public void remove_OnIdle(cyraTia.IetLineEvents_OnIdleEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Equality compares the target and method of the delegates.
-                        if ((helper1.m_OnIdleDelegate != null) && helper1.m_OnIdleDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnIdleDelegate != null) && sinkHelper.m_OnIdleDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
-                            // num2 is the count from before RemoveAt, so 1 means the list is now
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            // count holds the size from before RemoveAt, so 1 means the list is now
                             // empty.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -2435,13 +2435,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2453,26 +2453,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnMessageOff(cyraTia.IetLineEvents_OnMessageOffEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // The helper answers only for OnMessageOff.
-                helper1.m_OnMessageOffDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnMessageOffDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2484,27 +2484,27 @@ namespace cyraTia
         /// </summary>
         public void remove_OnMessageOff(cyraTia.IetLineEvents_OnMessageOffEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // A null field means the helper belongs to another event.
-                        if ((helper1.m_OnMessageOffDelegate != null) && helper1.m_OnMessageOffDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnMessageOffDelegate != null) && sinkHelper.m_OnMessageOffDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // Teardown happens only after the final subscription has been removed.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -2512,13 +2512,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2530,26 +2530,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnMessageOn(cyraTia.IetLineEvents_OnMessageOnEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Only the OnMessageOn field is set.
-                helper1.m_OnMessageOnDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnMessageOnDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2561,27 +2561,27 @@ namespace cyraTia
         /// </summary>
         public void remove_OnMessageOn(cyraTia.IetLineEvents_OnMessageOnEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // The null test skips helpers created for other events.
-                        if ((helper1.m_OnMessageOnDelegate != null) && helper1.m_OnMessageOnDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnMessageOnDelegate != null) && sinkHelper.m_OnMessageOnDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // Both fields are cleared only when this removal empties the list.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -2589,13 +2589,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2607,26 +2607,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnOffering(cyraTia.IetLineEvents_OnOfferingEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // This helper is bound to OnOffering only.
-                helper1.m_OnOfferingDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnOfferingDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2639,27 +2639,27 @@ namespace cyraTia
         /// </summary>
         public void remove_OnOffering(cyraTia.IetLineEvents_OnOfferingEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Delegates built from the same target and method compare equal here.
-                        if ((helper1.m_OnOfferingDelegate != null) && helper1.m_OnOfferingDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnOfferingDelegate != null) && sinkHelper.m_OnOfferingDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // A count of 1 before removal means no subscriptions remain.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -2667,13 +2667,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2685,26 +2685,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnRedirectingID(cyraTia.IetLineEvents_OnRedirectingIDEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Only this delegate field is set on the helper.
-                helper1.m_OnRedirectingIDDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnRedirectingIDDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2716,27 +2716,27 @@ namespace cyraTia
         /// </summary>
         public void remove_OnRedirectingID(cyraTia.IetLineEvents_OnRedirectingIDEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Helpers for other events fail this test because their field is null.
-                        if ((helper1.m_OnRedirectingIDDelegate != null) && helper1.m_OnRedirectingIDDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnRedirectingIDDelegate != null) && sinkHelper.m_OnRedirectingIDDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // The connection point is released only when the list becomes empty.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -2744,13 +2744,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2762,26 +2762,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnRedirectionID(cyraTia.IetLineEvents_OnRedirectionIDEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Ties the helper to OnRedirectionID alone.
-                helper1.m_OnRedirectionIDDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnRedirectionIDDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2793,29 +2793,29 @@ namespace cyraTia
         /// </summary>
         public void remove_OnRedirectionID(cyraTia.IetLineEvents_OnRedirectionIDEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Only helpers created by the OnRedirectionID add method pass the null
                         // test.
-                        if ((helper1.m_OnRedirectionIDDelegate != null) && helper1.m_OnRedirectionIDDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnRedirectionIDDelegate != null) && sinkHelper.m_OnRedirectionIDDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
-                            // Example: if this was the only subscription, num2 is 1 and both
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            // Example: if this was the only subscription, count is 1 and both
                             // fields become null.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -2823,13 +2823,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2842,26 +2842,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnRing(cyraTia.IetLineEvents_OnRingEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // This helper carries only the OnRing delegate.
-                helper1.m_OnRingDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnRingDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2874,28 +2874,28 @@ namespace cyraTia
         /// </summary>
         public void remove_OnRing(cyraTia.IetLineEvents_OnRingEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // A null field marks a helper created for another event.
-                        if ((helper1.m_OnRingDelegate != null) && helper1.m_OnRingDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnRingDelegate != null) && sinkHelper.m_OnRingDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
-                            // num2 is the count from before RemoveAt, so 1 means the list is now
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            // count holds the size from before RemoveAt, so 1 means the list is now
                             // empty.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -2903,13 +2903,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2921,26 +2921,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnRingBack(cyraTia.IetLineEvents_OnRingBackEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Only the OnRingBack field is filled.
-                helper1.m_OnRingBackDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnRingBackDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2952,27 +2952,27 @@ namespace cyraTia
         /// </summary>
         public void remove_OnRingBack(cyraTia.IetLineEvents_OnRingBackEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Matching compares the delegate's target and method.
-                        if ((helper1.m_OnRingBackDelegate != null) && helper1.m_OnRingBackDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnRingBackDelegate != null) && sinkHelper.m_OnRingBackDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // Teardown happens only after the last subscription has been removed.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -2980,13 +2980,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -2998,26 +2998,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnSilence(cyraTia.IetLineEvents_OnSilenceEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // The helper answers only for OnSilence.
-                helper1.m_OnSilenceDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnSilenceDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -3029,28 +3029,28 @@ namespace cyraTia
         /// </summary>
         public void remove_OnSilence(cyraTia.IetLineEvents_OnSilenceEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Helpers for other events keep this field null and are skipped.
-                        if ((helper1.m_OnSilenceDelegate != null) && helper1.m_OnSilenceDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnSilenceDelegate != null) && sinkHelper.m_OnSilenceDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // The connection point is released only when this removal empties the
                             // list.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -3058,13 +3058,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -3076,26 +3076,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnSpecialInfo(cyraTia.IetLineEvents_OnSpecialInfoEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Only this delegate is set on the helper.
-                helper1.m_OnSpecialInfoDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnSpecialInfoDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -3108,27 +3108,27 @@ namespace cyraTia
         /// </summary>
         public void remove_OnSpecialInfo(cyraTia.IetLineEvents_OnSpecialInfoEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // The null test skips helpers that belong to other events.
-                        if ((helper1.m_OnSpecialInfoDelegate != null) && helper1.m_OnSpecialInfoDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnSpecialInfoDelegate != null) && sinkHelper.m_OnSpecialInfoDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // A count of 1 before removal means this was the final subscription.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -3136,13 +3136,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -3154,26 +3154,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnTAPIMessage(cyraTia.IetLineEvents_OnTAPIMessageEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Ties the helper to OnTAPIMessage alone.
-                helper1.m_OnTAPIMessageDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnTAPIMessageDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -3185,27 +3185,27 @@ namespace cyraTia
         /// </summary>
         public void remove_OnTAPIMessage(cyraTia.IetLineEvents_OnTAPIMessageEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Only helpers created by the OnTAPIMessage add method pass the null test.
-                        if ((helper1.m_OnTAPIMessageDelegate != null) && helper1.m_OnTAPIMessageDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnTAPIMessageDelegate != null) && sinkHelper.m_OnTAPIMessageDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // Both fields are cleared only when the list becomes empty.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -3213,13 +3213,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -3231,26 +3231,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnTAPIReply(cyraTia.IetLineEvents_OnTAPIReplyEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // This helper is bound to OnTAPIReply only.
-                helper1.m_OnTAPIReplyDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnTAPIReplyDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -3262,27 +3262,27 @@ namespace cyraTia
         /// </summary>
         public void remove_OnTAPIReply(cyraTia.IetLineEvents_OnTAPIReplyEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // Equality compares the target and method of the delegates.
-                        if ((helper1.m_OnTAPIReplyDelegate != null) && helper1.m_OnTAPIReplyDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnTAPIReplyDelegate != null) && sinkHelper.m_OnTAPIReplyDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
-                            // num2 is the count from before RemoveAt, so 1 means nothing remains.
-                            if (num2 <= 1)
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                            // count holds the size from before RemoveAt, so 1 means none remain.
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -3290,13 +3290,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -3309,26 +3309,26 @@ namespace cyraTia
         /// </summary>
         public void add_OnLog(cyraTia.IetLineEvents_OnLogEventHandler handler)
         {
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            int num1;
-            bool flag1 = false;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            int cookie;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                helper1 = new cyraTia.IetLineEvents_SinkHelper();
-                this.m_ConnectionPoint.Advise(helper1, out num1);
-                helper1.m_dwCookie = num1;
+                sinkHelper = new cyraTia.IetLineEvents_SinkHelper();
+                this.m_ConnectionPoint.Advise(sinkHelper, out cookie);
+                sinkHelper.m_dwCookie = cookie;
                 // Only the OnLog field is set on this helper.
-                helper1.m_OnLogDelegate = handler;
-                this.m_aEventSinkHelpers.Add(helper1);
+                sinkHelper.m_OnLogDelegate = handler;
+                this.m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
@@ -3341,28 +3341,28 @@ namespace cyraTia
         /// </summary>
         public void remove_OnLog(cyraTia.IetLineEvents_OnLogEventHandler handler)
         {
-            int num2;
-            int num1;
-            cyraTia.IetLineEvents_SinkHelper helper1;
-            bool flag1 = false;
+            int count;
+            int i;
+            cyraTia.IetLineEvents_SinkHelper sinkHelper;
+            bool lockTaken = false;
             try
             {
-                System.Threading.Monitor.Enter(this, ref flag1);
+                System.Threading.Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
-                    num2 = this.m_aEventSinkHelpers.Count;
-                    num1 = 0;
-                    while (num1 < num2)
+                    count = this.m_aEventSinkHelpers.Count;
+                    i = 0;
+                    while (i < count)
                     {
-                        helper1 = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[num1];
+                        sinkHelper = (cyraTia.IetLineEvents_SinkHelper)this.m_aEventSinkHelpers[i];
                         // A null field means the helper was created for another event.
-                        if ((helper1.m_OnLogDelegate != null) && helper1.m_OnLogDelegate.Equals(handler))
+                        if ((sinkHelper.m_OnLogDelegate != null) && sinkHelper.m_OnLogDelegate.Equals(handler))
                         {
-                            this.m_aEventSinkHelpers.RemoveAt(num1);
-                            this.m_ConnectionPoint.Unadvise(helper1.m_dwCookie);
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
                             // The connection point is released only after the last subscription of
                             // any event has been removed.
-                            if (num2 <= 1)
+                            if (count <= 1)
                             {
                                 Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                 this.m_ConnectionPoint = null;
@@ -3370,13 +3370,13 @@ namespace cyraTia
                             }
                             break;
                         }
-                        num1++;
+                        i++;
                     }
                 }
             }
             finally
             {
-                if (flag1)
+                if (lockTaken)
                 {
                     System.Threading.Monitor.Exit(this);
                 }
