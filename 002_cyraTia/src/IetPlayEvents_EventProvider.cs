@@ -10,18 +10,18 @@ namespace cyraTia
     {
         
         /// <summary>
-        /// Resolves the connection point for the event interface whose IID is in g, then starts an
-        /// empty helper list. Each add_ method calls this lazily, on first use and again after the
+        /// Resolves the connection point for the event interface whose IID is in guid, then starts
+        /// an empty helper list. Each add_ method calls this lazily, on first use and again after the
         /// last handler was removed, so both fields must end up non-null.
         /// </summary>
         private void Init()
         {
-            IConnectionPoint pCP = default(IConnectionPoint);
-            System.Guid g = new System.Guid("{182b7ee5-58a6-4b4a-8290-99d6c330ffdc}");
+            IConnectionPoint connectionPoint = default(IConnectionPoint);
+            System.Guid guid = new System.Guid("{182b7ee5-58a6-4b4a-8290-99d6c330ffdc}");
             // FindConnectionPoint takes the IID by ref. A failure HRESULT surfaces as an exception
             // before either field is set, so the next add_ simply tries again.
-            this.m_ConnectionPointContainer.FindConnectionPoint(ref g, out pCP);
-            this.m_ConnectionPoint = ((IConnectionPoint)(pCP));
+            this.m_ConnectionPointContainer.FindConnectionPoint(ref guid, out connectionPoint);
+            this.m_ConnectionPoint = connectionPoint;
             // One list is shared by all seven event kinds. Each entry stands for exactly one
             // Advise subscription.
             this.m_aEventSinkHelpers = new ArrayList();
