@@ -184,7 +184,6 @@ Public Class ctiCallControl
                 If AxetLine1.CallHangup() Then
                     pbDialHangUp.Image = My.Resources.PhoneGreen32
                     pbDialHangUp.Tag = "CALL"
-                Else
                 End If
             Case "ERROR"
                 MessageBox.Show("Leitung ist inaktiv", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -19,12 +19,8 @@ Public Class ctiConfigControl
 
     Public Sub New()
 
-        Try
-            ' This call is required by the designer.
-            InitializeComponent()
-        Catch ex As Exception
-            Throw
-        End Try
+        ' This call is required by the designer.
+        InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.
 
     End Sub
